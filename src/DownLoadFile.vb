@@ -103,18 +103,18 @@ Public Class DownLoadFile
             If Not oDirInfo.Exists Then
                 oDirInfo.Create()
             End If
-            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, System.IO.File.Create(sFilePath & "\ExcelPrint\" & sFileName))
+            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, System.IO.File.Create(sFilePath & "\ExcelPrint\" & sFileName), True)
         ElseIf bUpdate Then
             Dim oDirInfo As New DirectoryInfo(sFilePath & "\Upgrade")
             If Not oDirInfo.Exists Then
                 oDirInfo.Create()
             End If
             Dim nOutFile As FileStream = System.IO.File.Create(sFilePath & "\Upgrade\" & sFileName)
-            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, nOutFile)
+            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, nOutFile, True)
             nOutFile.Close()
         Else
             Dim nOutFile As FileStream = System.IO.File.Create(sFilePath & "\" & sFileName)
-            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, nOutFile)
+            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, nOutFile, True)
             nOutFile.Close()
         End If
     End Sub

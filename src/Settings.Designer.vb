@@ -51,6 +51,16 @@ Partial Friend NotInheritable Class MySettings
             Return CType(Me("iSetup_WebTSStartup2_TSStartUp"), String)
         End Get
     End Property
+
+    <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), _
+     Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl), _
+     Global.System.Configuration.DefaultSettingValueAttribute("http://localhost/WebTSStartup/TSStartup.asmx")> _
+    Public ReadOnly Property iSetup_WebTSStartup_TSStartUp() As String
+        Get
+            Return CType(Me("iSetup_WebTSStartup_TSStartUp"), String)
+        End Get
+    End Property
 End Class
 
 Namespace My
