@@ -1,14 +1,6 @@
 Option Strict Off
 Option Explicit On
 
-Imports System
-Imports System.ComponentModel
-Imports System.Data
-Imports System.Diagnostics
-Imports System.Web.Services
-Imports System.Web.Services.Protocols
-Imports System.Xml.Serialization
-
 Namespace WebTSStartup
     
     ''' <summary>

@@ -4,8 +4,6 @@
 ' - the two directory web services (legacy WebTSStartup and WebTSStartup2) on http://localhost/,
 '   answering the SOAP 1.1 call PChkClientID from <folder>\<first path segment>.xml.
 ' Usage: StandInServer.exe [folder], the folder being the data folder beside it by default.
-Imports System.Collections
-Imports System.Data
 Imports System.IO
 Imports System.Net
 Imports System.Runtime.Remoting

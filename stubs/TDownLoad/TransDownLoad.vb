@@ -1,7 +1,6 @@
 ' Stand-in for the download server's remote type TDownLoad.TransDownLoad, which lives outside this
 ' program. It serves the files of one folder, set by its host in sFilePath, with only the members
 ' that iSetup's DownLoadFile calls.
-Imports System.Data
 Imports System.IO
 
 Public Class TransDownLoad
