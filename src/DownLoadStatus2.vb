@@ -18,6 +18,11 @@ Public Class DownLoadStatus2
     End Sub
 
     Public Sub PSetProssValue(ByVal iAll As Integer, ByVal iHaved As Integer, ByVal bClose As Boolean)
+        ' The worker's calls run on the dialog's own thread.
+        If InvokeRequired Then
+            Invoke(New Action(Of Integer, Integer, Boolean)(AddressOf PSetProssValue), iAll, iHaved, bClose)
+            Return
+        End If
         ' A zero total skips the update and the division. 512000 of 1024000 bytes shows
         ' "500kb/1000kb (50.00%)".
         If Not iAll = 0 Then
@@ -31,17 +36,19 @@ Public Class DownLoadStatus2
         End If
         If bClose Then  '关闭并提示下一步安装
             ' The half-second pause leaves the last state visible before closing.
+            Application.DoEvents()
             Threading.Thread.Sleep(500)
             bAllowClose = True : Me.DialogResult = Windows.Forms.DialogResult.OK
         End If
     End Sub
 
     ''' <summary>
-    ''' The worker starts before the modal dialog shows. It must call PSetProssValue with bClose
+    ''' The worker starts once the modal dialog shows. It must call PSetProssValue with bClose
     ''' True, or the dialog stays open until cancelled.
     ''' </summary>
     Public Overloads Function ShowDialog(ByRef th As Threading.Thread) As System.Windows.Forms.DialogResult '多线程调用模式窗体
-        th.Start()
+        Dim thWorker As Threading.Thread = th
+        AddHandler Shown, Sub() thWorker.Start()
         Return ShowDialog()
     End Function
 End Class

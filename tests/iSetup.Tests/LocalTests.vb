@@ -63,10 +63,21 @@ Public Class LocalTests
         Using frm As New DownLoadStatus2
             frm.PSetProssValue(1024000, 512000, False)
             Assert.Equal("已下载/总大小 : 500kb/1000kb (50.00%)", frm.Controls("lblFileMsg").Text)
-            ' A close before the worker says so is refused.
+            ' A close before the worker says so is refused. The worker starts once the dialog
+            ' shows, and its calls touch no control from its own thread.
             AddHandler frm.Shown, Sub() frm.Close()
-            Dim th As New Thread(Sub() frm.PSetProssValue(2, 2, True))
-            Assert.Equal(DialogResult.OK, frm.ShowDialog(th))
+            Dim bShown As Boolean = False
+            Dim th As New Thread(Sub()
+                                     bShown = frm.Visible
+                                     frm.PSetProssValue(2, 2, True)
+                                 End Sub)
+            Control.CheckForIllegalCrossThreadCalls = True
+            Try
+                Assert.Equal(DialogResult.OK, frm.ShowDialog(th))
+            Finally
+                Control.CheckForIllegalCrossThreadCalls = False
+            End Try
+            Assert.True(bShown)
         End Using
     End Sub
 
