@@ -37,7 +37,7 @@ Public Class IPPort
         If RetDataset Is Nothing Then
             Return sIP
         End If
-        If RetDataset.Tables(0).Rows.Count = 0 Then
+        If RetDataset.Tables.Count = 0 OrElse RetDataset.Tables(0).Rows.Count = 0 Then
             sIP = "" '密码错误，没有返回值
         Else
             sHttpPort = RetDataset.Tables(0).Rows(0)("JHttpPort")
@@ -48,10 +48,12 @@ Public Class IPPort
 
     Private Sub PChkClientID(ByVal sUnitID As String)
         ' The check digits are tested before any network call. An ID that fails them leaves
-        ' RetDataset Nothing and so gives an empty address.
-        If PCheckkUnitID(CInt(sUnitID)) Then
+        ' RetDataset Nothing and so gives an empty address, as does an ID that is no Integer.
+        Dim iUnitID As Integer
+        Integer.TryParse(sUnitID, iUnitID)
+        If PCheckkUnitID(iUnitID) Then
             Try
-                RetDataset = oTSStartup.PChkClientID(CInt(sUnitID)) '兼容老客户
+                RetDataset = oTSStartup.PChkClientID(iUnitID) '兼容老客户
             Catch ex As Exception
                 RetDataset = Nothing
             End Try
@@ -59,7 +61,7 @@ Public Class IPPort
                 ' The second service is asked when the first throws, returns no table or returns
                 ' no rows.
                 If RetDataset Is Nothing OrElse RetDataset.Tables.Count = 0 OrElse RetDataset.Tables(0).Rows.Count = 0 Then '在WebTSStartup中，没有找到，此直接更换链接定向到新的链接中
-                    RetDataset = oWebTSStartup2.PChkClientID(CInt(sUnitID))
+                    RetDataset = oWebTSStartup2.PChkClientID(iUnitID)
                 End If
             Catch ex As Exception
                 RetDataset = Nothing
@@ -76,6 +78,7 @@ Public Class IPPort
         Dim i As Integer
         Dim i1 As Integer, i2 As Integer
         Try
+            bLocal = False
             sr = New StreamReader(sPath & "\AStationPara.dat")
             spack = sr.ReadLine
             spack = sr.ReadLine

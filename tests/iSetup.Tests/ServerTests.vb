@@ -32,6 +32,7 @@ Public Class ServerTests
     <InlineData("1000004201", "127.0.0.1")>
     <InlineData("1000016400", "")>
     <InlineData("1000004101", "")>
+    <InlineData("10000041AB", "")>
     Public Sub PClientLogin_AsksTheLegacyServiceThenTheNewOne(ByVal sUnitID As String, ByVal sExpected As String)
         Dim oIPPort As IPPort = PLogin(LocalTests.PNewFolder(), sUnitID)
         Assert.Equal(sExpected, oIPPort.sIP)
