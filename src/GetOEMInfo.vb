@@ -57,23 +57,26 @@ Public Class GetOEMInfo
 
         Dim em As IDictionaryEnumerator
         Dim iIndex As Integer = 0
-        em = myReader.GetEnumerator()
-        ' Keys are a column name followed by the OEM ID. From the fourth character on, the first
-        ' all-numeric suffix is taken, so "JCnName12" gives ID 12 and column "JCnName". A name
-        ' that is not one of the columns above throws.
-        While em.MoveNext()
-            Dim iSDictEntry As Object = em.Current
-            For i As Integer = 3 To iSDictEntry.Key.ToString().Length
-                If IsNumeric(iSDictEntry.Key.ToString.Substring(i)) Then
-                    iIndex = iSDictEntry.Key.ToString.Substring(i)
-                    Exit For
+        Try
+            em = myReader.GetEnumerator()
+            ' Keys are a column name followed by the OEM ID. From the fourth character on, the first
+            ' all-numeric suffix is taken, so "JCnName12" gives ID 12 and column "JCnName". A name
+            ' that is not one of the columns above throws.
+            While em.MoveNext()
+                Dim iSDictEntry As Object = em.Current
+                For i As Integer = 3 To iSDictEntry.Key.ToString().Length
+                    If IsNumeric(iSDictEntry.Key.ToString.Substring(i)) Then
+                        iIndex = iSDictEntry.Key.ToString.Substring(i)
+                        Exit For
+                    End If
+                Next
+                If iOEMID = iIndex Then
+                    dr(iSDictEntry.Key.ToString().Replace(iIndex.ToString(), "")) = iSDictEntry.Value
                 End If
-            Next
-            If iOEMID = iIndex Then
-                dr(iSDictEntry.Key.ToString().Replace(iIndex.ToString(), "")) = iSDictEntry.Value
-            End If
-        End While
-        myReader.Close()
+            End While
+        Finally
+            myReader.Close()
+        End Try
         Return ds
     End Function
 
