@@ -72,11 +72,8 @@ Public Class LocalTests
                                      frm.PSetProssValue(2, 2, True)
                                  End Sub)
             Control.CheckForIllegalCrossThreadCalls = True
-            Try
-                Assert.Equal(DialogResult.OK, frm.ShowDialog(th))
-            Finally
-                Control.CheckForIllegalCrossThreadCalls = False
-            End Try
+            Assert.Equal(DialogResult.OK, frm.ShowDialog(th))
+            Control.CheckForIllegalCrossThreadCalls = False
             Assert.True(bShown)
         End Using
     End Sub
