@@ -13,25 +13,23 @@ Public Class DownLoadFile
     End Sub
 
     Public Function PChkConnect() As Boolean
-        Dim bFalg As Boolean = False
-        bFalg = objTransDownLoad.PChkConnect()
-        Return bFalg
+        Return objTransDownLoad.PChkConnect()
     End Function
 
     Public Function PRecStreamAndZipFile(ByVal iFunctionID As Integer, ByVal sFilePath As String, ByVal sFileName As String, Optional ByVal bUpdate As Boolean = False) As Integer
         Dim iFlag As Integer = 1
         Try
-            Dim bAccount() As Byte = Nothing
+            Dim bFileData() As Byte = Nothing
             Dim lFileLength As Long
-            bAccount = objTransDownLoad.PReadStreamFile(sFileName, lFileLength)
-            If Not bAccount Is Nothing Then
-                If bAccount.Length <> lFileLength Then
+            bFileData = objTransDownLoad.PReadStreamFile(sFileName, lFileLength)
+            If Not bFileData Is Nothing Then
+                If bFileData.Length <> lFileLength Then
                     iFlag = -1
                 Else
-                    Dim o As New IO.MemoryStream(bAccount)
+                    Dim oInStream As New IO.MemoryStream(bFileData)
                     If sFileName = "LabelStyle1.frx" And IO.File.Exists(sFilePath & "\LabelStyle1.frx") Then Exit Try
                     If sFileName = "LabelStyle2.frx" And IO.File.Exists(sFilePath & "\LabelStyle2.frx") Then Exit Try
-                    Call PUnBZip2SharpZipFile(sFilePath, o, sFileName, bUpdate)
+                    Call PUnBZip2SharpZipFile(sFilePath, oInStream, sFileName, bUpdate)
                 End If
             End If
         Catch ex As System.Exception
@@ -75,8 +73,8 @@ Public Class DownLoadFile
         Return sTarget
     End Function
 
-    Private Sub PUnZipSharpZipFile(ByVal sFilePath As String, ByVal oSteam As IO.Stream, ByVal sFileName As String)
-        Dim oZipStream As New ICSharpCode.SharpZipLib.Zip.ZipInputStream(oSteam)
+    Private Sub PUnZipSharpZipFile(ByVal sFilePath As String, ByVal oInStream As IO.Stream, ByVal sFileName As String)
+        Dim oZipStream As New ICSharpCode.SharpZipLib.Zip.ZipInputStream(oInStream)
         Dim oZipEntry As ICSharpCode.SharpZipLib.Zip.ZipEntry = oZipStream.GetNextEntry()
         While Not IsNothing(oZipEntry)
             Dim iSize As Integer = 4096
@@ -96,26 +94,26 @@ Public Class DownLoadFile
         oZipStream.Close()
     End Sub
 
-    Private Sub PUnBZip2SharpZipFile(ByVal sFilePath As String, ByVal oSteam As IO.Stream, ByVal sFileName As String, ByVal bUpdate As Boolean)
+    Private Sub PUnBZip2SharpZipFile(ByVal sFilePath As String, ByVal oInStream As IO.Stream, ByVal sFileName As String, ByVal bUpdate As Boolean)
 
         If sFileName = "ExcelStyle.exe" Or sFileName = "ExcelWorkbook.dll" Or sFileName = "Template.xls" Then
             Dim oDirInfo As New DirectoryInfo(sFilePath & "\ExcelPrint")
             If Not oDirInfo.Exists Then
                 oDirInfo.Create()
             End If
-            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, System.IO.File.Create(sFilePath & "\ExcelPrint\" & sFileName), True)
+            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oInStream, System.IO.File.Create(sFilePath & "\ExcelPrint\" & sFileName), True)
         ElseIf bUpdate Then
             Dim oDirInfo As New DirectoryInfo(sFilePath & "\Upgrade")
             If Not oDirInfo.Exists Then
                 oDirInfo.Create()
             End If
-            Dim nOutFile As FileStream = System.IO.File.Create(sFilePath & "\Upgrade\" & sFileName)
-            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, nOutFile, True)
-            nOutFile.Close()
+            Dim oOutFile As FileStream = System.IO.File.Create(sFilePath & "\Upgrade\" & sFileName)
+            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oInStream, oOutFile, True)
+            oOutFile.Close()
         Else
-            Dim nOutFile As FileStream = System.IO.File.Create(sFilePath & "\" & sFileName)
-            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oSteam, nOutFile, True)
-            nOutFile.Close()
+            Dim oOutFile As FileStream = System.IO.File.Create(sFilePath & "\" & sFileName)
+            ICSharpCode.SharpZipLib.BZip2.BZip2.Decompress(oInStream, oOutFile, True)
+            oOutFile.Close()
         End If
     End Sub
 
