@@ -17,10 +17,10 @@ Public Class DownLoadStatus2
         If bAllowClose = False Then e.Cancel = True
     End Sub
 
-    Public Sub PSetProssValue(ByVal iAll As Integer, ByVal iHaved As Integer, ByVal bClose As Boolean)
+    Public Sub PSetProgressValue(ByVal iAll As Integer, ByVal iHaved As Integer, ByVal bClose As Boolean)
         ' The worker's calls run on the dialog's own thread.
         If InvokeRequired Then
-            Invoke(New Action(Of Integer, Integer, Boolean)(AddressOf PSetProssValue), iAll, iHaved, bClose)
+            Invoke(New Action(Of Integer, Integer, Boolean)(AddressOf PSetProgressValue), iAll, iHaved, bClose)
             Return
         End If
         ' A zero total skips the update and the division. 512000 of 1024000 bytes shows
@@ -43,7 +43,7 @@ Public Class DownLoadStatus2
     End Sub
 
     ''' <summary>
-    ''' The worker starts once the modal dialog shows. It must call PSetProssValue with bClose
+    ''' The worker starts once the modal dialog shows. It must call PSetProgressValue with bClose
     ''' True, or the dialog stays open until cancelled.
     ''' </summary>
     Public Overloads Function ShowDialog(ByRef th As Threading.Thread) As System.Windows.Forms.DialogResult '多线程调用模式窗体

@@ -1,6 +1,6 @@
 Imports System
 Imports System.IO
-Imports System.net
+Imports System.Net
 Public Class IPPort
 
     Public sPath As String
@@ -51,7 +51,7 @@ Public Class IPPort
         ' RetDataset Nothing and so gives an empty address, as does an ID that is no Integer.
         Dim iUnitID As Integer
         Integer.TryParse(sUnitID, iUnitID)
-        If PCheckkUnitID(iUnitID) Then
+        If PCheckUnitID(iUnitID) Then
             Try
                 RetDataset = oTSStartup.PChkClientID(iUnitID) '兼容老客户
             Catch ex As Exception
@@ -147,7 +147,7 @@ Public Class IPPort
     ''' C as the last two: B must equal (C + (A + 67) * 23) mod 100. For A = 100000 and C = 00 that
     ''' is 2301541 mod 100 = 41, so 1000004100 passes.
     ''' </summary>
-    Public Function PCheckkUnitID(ByVal iUnitID As Integer) As Boolean
+    Public Function PCheckUnitID(ByVal iUnitID As Integer) As Boolean
         If iUnitID < 1000000000 Then Return False
         Dim strID As String = iUnitID
         Dim iLen As Integer = Len(strID)

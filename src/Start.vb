@@ -49,9 +49,9 @@ Module Start
         Dim th As New Thread(Sub()
                                  For i As Integer = 0 To sFiles.Length - 1
                                      If oDownLoadFile.PRecStreamAndZipFile(0, sPath, sFiles(i)) = -1 Then sFailed &= vbCrLf & sFiles(i)
-                                     frmDownLoad.PSetProssValue(sFiles.Length, i + 1, i = sFiles.Length - 1)
+                                     frmDownLoad.PSetProgressValue(sFiles.Length, i + 1, i = sFiles.Length - 1)
                                  Next
-                                 If sFiles.Length = 0 Then frmDownLoad.PSetProssValue(0, 0, True)
+                                 If sFiles.Length = 0 Then frmDownLoad.PSetProgressValue(0, 0, True)
                              End Sub)
         th.IsBackground = True
         If frmDownLoad.ShowDialog(th) = DialogResult.OK Then

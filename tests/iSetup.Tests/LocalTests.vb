@@ -22,9 +22,9 @@ Public Class LocalTests
     <Fact>
     Public Sub CheckDigits_PassOnlyForTenDigitIDsThatFit()
         Dim oIPPort As New IPPort
-        Assert.True(oIPPort.PCheckkUnitID(1000004100))
-        Assert.False(oIPPort.PCheckkUnitID(1000004101))
-        Assert.False(oIPPort.PCheckkUnitID(100000410))
+        Assert.True(oIPPort.PCheckUnitID(1000004100))
+        Assert.False(oIPPort.PCheckUnitID(1000004101))
+        Assert.False(oIPPort.PCheckUnitID(100000410))
     End Sub
 
     <Fact>
@@ -61,7 +61,7 @@ Public Class LocalTests
     <Fact>
     Public Sub DownLoadStatus2_ShowsProgressAndClosesWithOK()
         Using frm As New DownLoadStatus2
-            frm.PSetProssValue(1024000, 512000, False)
+            frm.PSetProgressValue(1024000, 512000, False)
             Assert.Equal("已下载/总大小 : 500kb/1000kb (50.00%)", frm.Controls("lblFileMsg").Text)
             ' A close before the worker says so is refused. The worker starts once the dialog
             ' shows, and its calls touch no control from its own thread.
@@ -69,7 +69,7 @@ Public Class LocalTests
             Dim bShown As Boolean = False
             Dim th As New Thread(Sub()
                                      bShown = frm.Visible
-                                     frm.PSetProssValue(2, 2, True)
+                                     frm.PSetProgressValue(2, 2, True)
                                  End Sub)
             Control.CheckForIllegalCrossThreadCalls = True
             Assert.Equal(DialogResult.OK, frm.ShowDialog(th))
