@@ -63,15 +63,15 @@ Public Class GetOEMInfo
             ' all-numeric suffix is taken, so "JCnName12" gives ID 12 and column "JCnName". A name
             ' that is not one of the columns above throws.
             While em.MoveNext()
-                Dim iSDictEntry As Object = em.Current
-                For i As Integer = 3 To iSDictEntry.Key.ToString().Length
-                    If IsNumeric(iSDictEntry.Key.ToString.Substring(i)) Then
-                        iIndex = iSDictEntry.Key.ToString.Substring(i)
+                Dim oDictEntry As Object = em.Current
+                For i As Integer = 3 To oDictEntry.Key.ToString().Length
+                    If IsNumeric(oDictEntry.Key.ToString.Substring(i)) Then
+                        iIndex = oDictEntry.Key.ToString.Substring(i)
                         Exit For
                     End If
                 Next
                 If iOEMID = iIndex Then
-                    dr(iSDictEntry.Key.ToString().Replace(iIndex.ToString(), "")) = iSDictEntry.Value
+                    dr(oDictEntry.Key.ToString().Replace(iIndex.ToString(), "")) = oDictEntry.Value
                 End If
             End While
         Finally

@@ -19,7 +19,7 @@ Public Class StatusForm
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
         MyBase.OnPaintBackground(e)
         ' A gradient brush cannot be built over a zero-width or zero-height rectangle.
-        If ClientRectangle <> New Rectangle(0, 0, 0, 0) And ClientSize.Width > 0 And ClientSize.Height > 0 Then
+        If ClientRectangle <> Rectangle.Empty And ClientSize.Width > 0 And ClientSize.Height > 0 Then
             Using br = New LinearGradientBrush(ClientRectangle, Color.FromArgb(252, 252, 254), System.Drawing.SystemColors.Control, 45)
                 e.Graphics.FillRectangle(br, ClientRectangle)
             End Using
